@@ -841,6 +841,7 @@ Friend Class Form1
                     tmp(21) = HI
                     tmp(22) = W
                     tmp(23) = 1
+                    Global.FMAvto.FMAvto.LPT.WriteLPT(tmp, LPTI, DelayBit, CShort(LPT_CE.SelectedIndex), CShort(LPT_DATA.SelectedIndex), CShort(LPT_CL.SelectedIndex), POW)
                     Exit Do
                 Else
                     ' RFN is in kHz, so adding StepN moves one step: 101700 + 100 = 101800, which
