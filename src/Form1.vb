@@ -166,6 +166,9 @@ Friend Class Form1
             SoundCard.Items.Add(CardList(i))
         Next i
         SoundCard.SelectedIndex = 0
+        fFile = FreeFile()
+        FileOpen(fFile, Direktory.Substring(0, Direktory.LastIndexOf("\")) & "\TDA7330.txt", OpenMode.Output)
+        Timer1.Enabled = True
         ' Subscribed last, after the USB device is enabled and the lists are filled.
         ' Form1_Disposed removes the handler, because otherwise the static SystemEvents would keep
         ' a reference to the form.
