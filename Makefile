@@ -3,7 +3,7 @@
 OUT = src/bin/Debug/net48
 RUNNER = $(or $(NUGET_PACKAGES),$(HOME)/.nuget/packages)/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
 export MONO_IOMAP = all
-export LANG = ru_RU.UTF-8
+RUN = env LANG=ru_RU.UTF-8 mono
 
 build:
 	dotnet build src -nologo -v q
@@ -12,8 +12,8 @@ build:
 	install -m 755 stubs/devcon.exe $(OUT)/devcon.exe
 
 start: build
-	cd $(OUT) && mono '.\FMAvtoFMAvto.exe'
+	cd $(OUT) && $(RUN) '.\FMAvtoFMAvto.exe'
 
 test: build
 	dotnet build tests -nologo -v q
-	xvfb-run -a mono $(RUNNER) tests/bin/Debug/net48/FMAvtoTests.dll -parallel none -noshadow
+	xvfb-run -a $(RUN) $(RUNNER) tests/bin/Debug/net48/FMAvtoTests.dll -parallel none -noshadow
