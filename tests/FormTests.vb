@@ -18,8 +18,7 @@ Public Class FormTests
 
     <Fact> Public Sub StartReplacesMalformedConfigWithDefaults()
         File.WriteAllText(Path.Combine(Folder, "config.xml"), "<APPCONFIG>")
-        Dim Setup As Form = Start()
-        Try
+        Using Setup As Form = Start()
             Dim Config As String = File.ReadAllText(Path.Combine(Folder, "config.xml"))
             Assert.Contains("<ADJUST>10700</ADJUST>", Config)
             Assert.Contains("<LPT>888</LPT>", Config)
@@ -30,15 +29,13 @@ Public Class FormTests
             Assert.Equal("D2", Ctl(Setup, "LPT_CL").Text)
             Assert.Equal("Нет", Ctl(Setup, "LPT_POWER").Text)
             Assert.StartsWith("enable USB", LastUsbLine())
-        Finally
-            Setup.Close()
-        End Try
+        End Using
     End Sub
 
     <Fact> Public Sub XmlSavesTheFieldsAndRefusesAnEmptyAdjust()
-        Dim Setup As Form = Start()
         Dim ConfigFile As String = Path.Combine(Folder, "config.xml")
-        Try
+        File.Delete(ConfigFile)
+        Using Setup As Form = Start()
             Ctl(Setup, "Adjust").Text = "10650"
             Ctl(Setup, "StepNet").SelectedIndex = 5
             Ctl(Setup, "XML").PerformClick()
@@ -49,15 +46,12 @@ Public Class FormTests
             Ctl(Setup, "Adjust").Text = ""
             Assert.Equal("Check Adjust", MessageOf(Sub() Ctl(Setup, "XML").PerformClick()))
             Assert.Equal(Config, File.ReadAllText(ConfigFile))
-        Finally
-            Setup.Close()
-        End Try
+        End Using
     End Sub
 
     <Fact> Public Sub SuspendTurnsTheTunerOffAndResumeTunesIt()
-        Dim Setup As Form = Start()
-        Dim PowerModeChanged As MethodInfo = Setup.GetType().GetMethod("PowerModeChanged", BindingFlags.NonPublic Or BindingFlags.Instance)
-        Try
+        Using Setup As Form = Start()
+            Dim PowerModeChanged As MethodInfo = Setup.GetType().GetMethod("PowerModeChanged", BindingFlags.NonPublic Or BindingFlags.Instance)
             File.WriteAllText(PortLog, "")
             PowerModeChanged.Invoke(Setup, {Nothing, New PowerModeChangedEventArgs(PowerModes.Suspend)})
             Assert.Equal(1, Words(632).Single()(17))
@@ -66,9 +60,7 @@ Public Class FormTests
             PowerModeChanged.Invoke(Setup, {Nothing, New PowerModeChangedEventArgs(PowerModes.Resume)})
             Assert.StartsWith("enable USB", LastUsbLine())
             Assert.Equal(0, Words(632).Single()(17))
-        Finally
-            Setup.Close()
-        End Try
+        End Using
     End Sub
 
     <Fact> Public Sub CloseDisablesUsb()
@@ -77,8 +69,7 @@ Public Class FormTests
     End Sub
 
     <Fact> Public Sub SetRFSendsTheDividerAndStepBits()
-        Dim Setup As Form = Start()
-        Try
+        Using Setup As Form = Start()
             File.WriteAllText(PortLog, "")
             Ctl(Setup, "Button1").PerformClick()
             Dim Word As Integer() = Words(632).Single()
@@ -90,14 +81,11 @@ Public Class FormTests
             Word = Words(632).Single()
             Assert.Equal(2248, Divider(Word))
             Assert.Equal(New Integer() {0, 0, 1, 1}, Word.Skip(20))
-        Finally
-            Setup.Close()
-        End Try
+        End Using
     End Sub
 
     <Fact> Public Sub TunerOffSetsEntry17AndHoldsThePowerPin()
-        Dim Setup As Form = Start()
-        Try
+        Using Setup As Form = Start()
             Ctl(Setup, "LPT_POWER").SelectedIndex = 4
             File.WriteAllText(PortLog, "")
             Ctl(Setup, "Button2").PerformClick()
@@ -105,14 +93,11 @@ Public Class FormTests
             Assert.Equal(1124, Divider(Word))
             Assert.Equal(New Integer() {0, 0, 0, 1, 0, 0, 0, 0, 0, 1}, Word.Skip(14))
             Assert.All(Writes(), Sub(Write) Assert.Equal(16, Write(1) And 16))
-        Finally
-            Setup.Close()
-        End Try
+        End Using
     End Sub
 
     <Fact> Public Sub BadFieldsShowAMessageAndWriteNothing()
-        Dim Setup As Form = Start()
-        Try
+        Using Setup As Form = Start()
             File.WriteAllText(PortLog, "")
             Ctl(Setup, "RF").Text = "abc"
             Assert.Equal("Check RF", MessageOf(Sub() Ctl(Setup, "Button1").PerformClick()))
@@ -125,27 +110,21 @@ Public Class FormTests
             Ctl(Setup, "Delay").Text = "200"
             Assert.Equal("0 < Delay > 100", MessageOf(Sub() Ctl(Setup, "Button2").PerformClick()))
             Assert.Empty(Writes())
-        Finally
-            Setup.Close()
-        End Try
+        End Using
     End Sub
 
     <Fact> Public Sub PinButtonsWriteOneBitToTheChosenPort()
-        Dim Setup As Form = Start()
-        Try
+        Using Setup As Form = Start()
             File.WriteAllText(PortLog, "")
             Ctl(Setup, "D3").Checked = True
             Ctl(Setup, "LPT").SelectedIndex = 0
             Ctl(Setup, "D0").Checked = True
             Assert.Equal({New Integer() {632, 8}, New Integer() {888, 1}}, Writes())
-        Finally
-            Setup.Close()
-        End Try
+        End Using
     End Sub
 
     <Fact> Public Sub TuneUpStepsUntilAStationOrTheBandEnd()
-        Dim Setup As Form = Start()
-        Try
+        Using Setup As Form = Start()
             Ctl(Setup, "Delay").Text = "0"
             Ctl(Setup, "Delay_Seek").Text = "0"
             Ctl(Setup, "Delay_Stout").Text = "0"
@@ -163,14 +142,11 @@ Public Class FormTests
             Dim Sent As List(Of Integer()) = Words(632)
             Assert.Equal({1, 0}, Sent.Select(Function(Word) Word(18)))
             Assert.Equal(1185, Divider(Sent.Last()))
-        Finally
-            Setup.Close()
-        End Try
+        End Using
     End Sub
 
     <Fact> Public Sub CardsAndTheirMixerLinesAreListed()
-        Dim Setup As Form = Start()
-        Try
+        Using Setup As Form = Start()
             Assert.Equal({"Stand-in Card 1", "Stand-in Card 2"}, Items(Setup, "SoundCard"))
             Assert.Equal({"SPEAKER/Master(0)", "LINEIN/Line In(1)", "MICROPHONE/Microphone(2)", "WAVEOUT/Wave(5)",
                           "SPEAKER_MUTE/Master Mute(8)", "LINEIN_MUTE/Line In Mute(9)", "MICROPHONE_MUTE/Microphone Mute(10)", "WAVEOUT_MUTE/Wave Mute(13)"},
@@ -178,14 +154,11 @@ Public Class FormTests
             Ctl(Setup, "SoundCard").SelectedIndex = 1
             Assert.Equal({"SPEAKER/Speakers(0)", "WAVEOUT/Wave(5)", "SPEAKER_MUTE/Speakers Mute(8)", "WAVEOUT_MUTE/Wave Mute(13)"},
                          Items(Setup, "SoundMixer"))
-        Finally
-            Setup.Close()
-        End Try
+        End Using
     End Sub
 
     <Fact> Public Sub VolumeBoxSetsTheLineVolume()
-        Dim Setup As Form = Start()
-        Try
+        Using Setup As Form = Start()
             Ctl(Setup, "SoundMixer").SelectedIndex = 1
             Ctl(Setup, "SoundVol1").Text = "42"
             Press(Ctl(Setup, "SoundVol1"))
@@ -193,28 +166,22 @@ Public Class FormTests
             Ctl(Setup, "SoundMixer").SelectedIndex = 1
             Assert.Equal(42, Ctl(Setup, "SoundVolue").Value)
             Assert.Equal("42", Ctl(Setup, "SoundVol1").Text)
-        Finally
-            Setup.Close()
-        End Try
+        End Using
     End Sub
 
     <Fact> Public Sub VolumeBoxPutsTheSliderBackForValuesOutOfRange()
-        Dim Setup As Form = Start()
-        Try
+        Using Setup As Form = Start()
             Dim Slider As String = CStr(Ctl(Setup, "SoundVolue").Value)
             For Each Typed As String In {"0", "150", "x"}
                 Ctl(Setup, "SoundVol1").Text = Typed
                 Press(Ctl(Setup, "SoundVol1"))
                 Assert.Equal(Slider, Ctl(Setup, "SoundVol1").Text)
             Next
-        Finally
-            Setup.Close()
-        End Try
+        End Using
     End Sub
 
     <Fact> Public Sub SliderSetsTheLineVolume()
-        Dim Setup As Form = Start()
-        Try
+        Using Setup As Form = Start()
             Ctl(Setup, "SoundMixer").SelectedIndex = 2
             Ctl(Setup, "SoundVolue").Value = 30
             GetType(TrackBar).GetMethod("OnScroll", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Ctl(Setup, "SoundVolue"), {EventArgs.Empty})
@@ -222,13 +189,12 @@ Public Class FormTests
             Ctl(Setup, "SoundMixer").SelectedIndex = 0
             Ctl(Setup, "SoundMixer").SelectedIndex = 2
             Assert.Equal(30, Ctl(Setup, "SoundVolue").Value)
-        Finally
-            Setup.Close()
-        End Try
+        End Using
     End Sub
 
     <Fact> Public Sub TdaLogHoldsOneBitPerClockRise()
         Dim WriteLPTNew As MethodInfo = Program.GetType("FMAvto.FMAvto.LPT").GetMethod("WriteLPTNew")
+        File.Delete(Path.Combine(Folder, "TDA7330.txt"))
         Dim Setup As Form = Start()
         For Each Bits As Integer In {0, 12, 0, 8, 8}
             WriteLPTNew.Invoke(Nothing, {632, Bits})
