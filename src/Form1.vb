@@ -261,14 +261,14 @@ Friend Class Form1
         tmp(21) = HI
         tmp(22) = W
         tmp(23) = 1
-        ' Decimal port base addresses: 888 = 0x378 and 632 = 0x278. Any other text leaves LPTI at
-        ' 0.
+        ' Decimal port base addresses: 888 = 0x378, 632 = 0x278 and 956 = 0x3BC. Any other text
+        ' leaves LPTI at 0.
         If LPT.Text = "LPT1" Then
             LPTI = 888
         ElseIf LPT.Text = "LPT2" Then
             LPTI = 632
         ElseIf LPT.Text = "LPT3" Then
-            LPTI = 902
+            LPTI = 956
         End If
         Try
             ' Assigning the Single to an Integer rounds the entered value. The result must lie
@@ -382,7 +382,7 @@ Friend Class Form1
         ElseIf LPT.Text = "LPT2" Then
             LPTI = 632
         ElseIf LPT.Text = "LPT3" Then
-            LPTI = 902
+            LPTI = 956
         End If
         Dim POW As Integer
         If LPT_POWER.SelectedIndex = 8 Then
@@ -504,7 +504,7 @@ Friend Class Form1
         ElseIf LPT.Text = "LPT2" Then
             LPTI = 632
         ElseIf LPT.Text = "LPT3" Then
-            LPTI = 902
+            LPTI = 956
         End If
         Try
             DelayBit = CSng(Delay.Text)
@@ -541,7 +541,7 @@ Friend Class Form1
         ElseIf LPT.Text = "LPT2" Then
             MyLPT = 632
         ElseIf LPT.Text = "LPT3" Then
-            MyLPT = 902
+            MyLPT = 956
         End If
         MyData = 1
         If D0.Checked = True Then
@@ -560,7 +560,7 @@ Friend Class Form1
         ElseIf LPT.Text = "LPT2" Then
             MyLPT = 632
         ElseIf LPT.Text = "LPT3" Then
-            MyLPT = 902
+            MyLPT = 956
         End If
         MyData = 2
         If D1.Checked = True Then
@@ -576,7 +576,7 @@ Friend Class Form1
         ElseIf LPT.Text = "LPT2" Then
             MyLPT = 632
         ElseIf LPT.Text = "LPT3" Then
-            MyLPT = 902
+            MyLPT = 956
         End If
         MyData = 4
         If D2.Checked = True Then
@@ -592,7 +592,7 @@ Friend Class Form1
         ElseIf LPT.Text = "LPT2" Then
             MyLPT = 632
         ElseIf LPT.Text = "LPT3" Then
-            MyLPT = 902
+            MyLPT = 956
         End If
         MyData = 8
         If D3.Checked = True Then
@@ -608,7 +608,7 @@ Friend Class Form1
         ElseIf LPT.Text = "LPT2" Then
             MyLPT = 632
         ElseIf LPT.Text = "LPT3" Then
-            MyLPT = 902
+            MyLPT = 956
         End If
         MyData = 16
         If D4.Checked = True Then
@@ -624,7 +624,7 @@ Friend Class Form1
         ElseIf LPT.Text = "LPT2" Then
             MyLPT = 632
         ElseIf LPT.Text = "LPT3" Then
-            MyLPT = 902
+            MyLPT = 956
         End If
         MyData = 32
         If D5.Checked = True Then
@@ -640,7 +640,7 @@ Friend Class Form1
         ElseIf LPT.Text = "LPT2" Then
             MyLPT = 632
         ElseIf LPT.Text = "LPT3" Then
-            MyLPT = 902
+            MyLPT = 956
         End If
         MyData = 64
         If D6.Checked = True Then
@@ -656,7 +656,7 @@ Friend Class Form1
         ElseIf LPT.Text = "LPT2" Then
             MyLPT = 632
         ElseIf LPT.Text = "LPT3" Then
-            MyLPT = 902
+            MyLPT = 956
         End If
         MyData = 128
         If D7.Checked = True Then
@@ -673,7 +673,7 @@ Friend Class Form1
         ElseIf LPT.Text = "LPT2" Then
             MyLPT = 632
         ElseIf LPT.Text = "LPT3" Then
-            MyLPT = 902
+            MyLPT = 956
         End If
         DataD = Global.FMAvto.FMAvto.LPT.ReadLPT(MyLPT)
         DataStr = Global.FMAvto.FMAvto.LPT.Bin(DataD, 8)
@@ -756,7 +756,7 @@ Friend Class Form1
         ElseIf LPT.Text = "LPT2" Then
             LPTI = 632
         ElseIf LPT.Text = "LPT3" Then
-            LPTI = 902
+            LPTI = 956
         End If
         Try
             DelayBit = CSng(Delay.Text)
