@@ -319,10 +319,8 @@ Friend Class Form1
         End Try
         Try
             DelayBit = CSng(Delay.Text)
-            ' OffTuner accepts only 0 to 100 here, a narrower range than the 0 to 1000 used by
-            ' SetTuner and TuneUp.
-            If DelayBit < 0 Or DelayBit > 100 Then
-                MsgBox("0 < Delay > 100")
+            If DelayBit < 0 Or DelayBit > 1000 Then
+                MsgBox("0 < Delay > 1000")
                 Exit Sub
             End If
         Catch ex As Exception

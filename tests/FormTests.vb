@@ -107,8 +107,7 @@ Public Class FormTests
             Ctl(Setup, "Adjust").Text = "10700"
             Ctl(Setup, "Delay").Text = "2000"
             Assert.Equal("0 < Delay > 1000", MessageOf(Sub() Ctl(Setup, "Button1").PerformClick()))
-            Ctl(Setup, "Delay").Text = "200"
-            Assert.Equal("0 < Delay > 100", MessageOf(Sub() Ctl(Setup, "Button2").PerformClick()))
+            Assert.Equal("0 < Delay > 1000", MessageOf(Sub() Ctl(Setup, "Button2").PerformClick()))
             Assert.Empty(Writes())
         End Using
     End Sub
