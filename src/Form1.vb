@@ -79,8 +79,11 @@ Friend Class Form1
         procDE.EnableRaisingEvents = True
         procDE.StartInfo.CreateNoWindow = True
         procDE.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
+        ' Exited can clear procDE on another thread before the wait, so the wait uses its own
+        ' reference.
+        Dim Started As Process = procDE
         procDE.Start()
-        procDE.WaitForExit()
+        Started.WaitForExit()
     End Sub
    
     Private Sub Form1_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
