@@ -169,6 +169,29 @@ Friend Class Form1
             SoundCard.Items.Add(CardList(i))
         Next i
         SoundCard.SelectedIndex = 0
+        ' The loaded config.xml is put into the fields, read back as XML_Click writes it: LPT as
+        ' the port address, the pins, card and mixer slot as indexes. Its volume is set on the line.
+        Select Case configxml.SelectSingleNode("/APPCONFIG/TUNER/LPT").InnerText
+            Case "888"
+                LPT.SelectedIndex = 0
+            Case "632"
+                LPT.SelectedIndex = 1
+            Case "956"
+                LPT.SelectedIndex = 2
+        End Select
+        LPT_CE.SelectedIndex = CInt(configxml.SelectSingleNode("/APPCONFIG/TUNER/LPTCE").InnerText)
+        LPT_DATA.SelectedIndex = CInt(configxml.SelectSingleNode("/APPCONFIG/TUNER/LPTDATA").InnerText)
+        LPT_CL.SelectedIndex = CInt(configxml.SelectSingleNode("/APPCONFIG/TUNER/LPTCL").InnerText)
+        Adjust.Text = configxml.SelectSingleNode("/APPCONFIG/TUNER/ADJUST").InnerText
+        StepNet.Text = configxml.SelectSingleNode("/APPCONFIG/TUNER/STEPNET").InnerText
+        Delay.Text = configxml.SelectSingleNode("/APPCONFIG/TUNER/DELAYBIT").InnerText
+        SoundCard.SelectedIndex = CInt(configxml.SelectSingleNode("/APPCONFIG/SOUND/CARD").InnerText)
+        For i = 0 To SoundMixer.Items.Count - 1
+            If SoundMixer.Items(i).EndsWith("(" & configxml.SelectSingleNode("/APPCONFIG/SOUND/MIXER").InnerText & ")") Then SoundMixer.SelectedIndex = i
+        Next i
+        SoundVolue.Value = CInt(configxml.SelectSingleNode("/APPCONFIG/SOUND/VOLUME").InnerText)
+        SoundVol1.Text = CStr(SoundVolue.Value)
+        mMixer.Volume(CurentMixer) = SoundVolue.Value
         fFile = FreeFile()
         FileOpen(fFile, Direktory.Substring(0, Direktory.LastIndexOf("\")) & "\TDA7330.txt", OpenMode.Output)
         Timer1.Enabled = True

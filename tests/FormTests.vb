@@ -18,12 +18,12 @@ Public Class FormTests
 
     <Fact> Public Sub StartReplacesMalformedConfigWithDefaults()
         File.WriteAllText(Path.Combine(Folder, "config.xml"), "<APPCONFIG>")
-        Using Setup As Form = Start()
+        Using Setup As Form = Start(True)
             Dim Config As String = File.ReadAllText(Path.Combine(Folder, "config.xml"))
             Assert.Contains("<ADJUST>10700</ADJUST>", Config)
             Assert.Contains("<LPT>888</LPT>", Config)
             Assert.Equal("100", Ctl(Setup, "StepNet").Text)
-            Assert.Equal("LPT2", Ctl(Setup, "LPT").Text)
+            Assert.Equal("LPT1", Ctl(Setup, "LPT").Text)
             Assert.Equal("D0", Ctl(Setup, "LPT_CE").Text)
             Assert.Equal("D1", Ctl(Setup, "LPT_DATA").Text)
             Assert.Equal("D2", Ctl(Setup, "LPT_CL").Text)
@@ -32,12 +32,15 @@ Public Class FormTests
         End Using
     End Sub
 
-    <Fact> Public Sub XmlSavesTheFieldsAndRefusesAnEmptyAdjust()
+    <Fact> Public Sub XmlSavesTheFieldsForTheNextStartAndRefusesAnEmptyAdjust()
         Dim ConfigFile As String = Path.Combine(Folder, "config.xml")
-        File.Delete(ConfigFile)
         Using Setup As Form = Start()
             Ctl(Setup, "Adjust").Text = "10650"
             Ctl(Setup, "StepNet").SelectedIndex = 5
+            Ctl(Setup, "LPT").SelectedIndex = 1
+            Ctl(Setup, "SoundMixer").SelectedIndex = 1
+            Ctl(Setup, "SoundVol1").Text = "42"
+            Press(Ctl(Setup, "SoundVol1"))
             Ctl(Setup, "XML").PerformClick()
             Dim Config As String = File.ReadAllText(ConfigFile)
             Assert.Contains("<ADJUST>10650</ADJUST>", Config)
@@ -46,6 +49,14 @@ Public Class FormTests
             Ctl(Setup, "Adjust").Text = ""
             Assert.Equal("Check Adjust", MessageOf(Sub() Ctl(Setup, "XML").PerformClick()))
             Assert.Equal(Config, File.ReadAllText(ConfigFile))
+            Ctl(Setup, "SoundVol1").Text = "10"
+            Press(Ctl(Setup, "SoundVol1"))
+        End Using
+        Using Setup As Form = Start(True)
+            Assert.Equal({"10650", "50", "LPT2", "LINEIN/Line In(1)"}, {"Adjust", "StepNet", "LPT", "SoundMixer"}.Select(Function(Name) Ctl(Setup, Name).Text))
+            Ctl(Setup, "SoundMixer").SelectedIndex = 0
+            Ctl(Setup, "SoundMixer").SelectedIndex = 1
+            Assert.Equal(42, Ctl(Setup, "SoundVolue").Value)
         End Using
     End Sub
 
@@ -54,12 +65,12 @@ Public Class FormTests
             Dim PowerModeChanged As MethodInfo = Setup.GetType().GetMethod("PowerModeChanged", BindingFlags.NonPublic Or BindingFlags.Instance)
             File.WriteAllText(PortLog, "")
             PowerModeChanged.Invoke(Setup, {Nothing, New PowerModeChangedEventArgs(PowerModes.Suspend)})
-            Assert.Equal(1, Words(632).Single()(17))
+            Assert.Equal(1, Words(888).Single()(17))
             Assert.StartsWith("disable USB", LastUsbLine())
             File.WriteAllText(PortLog, "")
             PowerModeChanged.Invoke(Setup, {Nothing, New PowerModeChangedEventArgs(PowerModes.Resume)})
             Assert.StartsWith("enable USB", LastUsbLine())
-            Assert.Equal(0, Words(632).Single()(17))
+            Assert.Equal(0, Words(888).Single()(17))
         End Using
     End Sub
 
@@ -72,13 +83,13 @@ Public Class FormTests
         Using Setup As Form = Start()
             File.WriteAllText(PortLog, "")
             Ctl(Setup, "Button1").PerformClick()
-            Dim Word As Integer() = Words(632).Single()
+            Dim Word As Integer() = Words(888).Single()
             Assert.Equal(1124, Divider(Word))
             Assert.Equal(New Integer() {0, 0, 0, 0, 0, 0, 0, 0, 0, 1}, Word.Skip(14))
             Ctl(Setup, "StepNet").SelectedIndex = 5
             File.WriteAllText(PortLog, "")
             Ctl(Setup, "Button1").PerformClick()
-            Word = Words(632).Single()
+            Word = Words(888).Single()
             Assert.Equal(2248, Divider(Word))
             Assert.Equal(New Integer() {0, 0, 1, 1}, Word.Skip(20))
         End Using
@@ -89,7 +100,7 @@ Public Class FormTests
             Ctl(Setup, "LPT_POWER").SelectedIndex = 4
             File.WriteAllText(PortLog, "")
             Ctl(Setup, "Button2").PerformClick()
-            Dim Word As Integer() = Words(632).Single()
+            Dim Word As Integer() = Words(888).Single()
             Assert.Equal(1124, Divider(Word))
             Assert.Equal(New Integer() {0, 0, 0, 1, 0, 0, 0, 0, 0, 1}, Word.Skip(14))
             Assert.All(Writes(), Sub(Write) Assert.Equal(16, Write(1) And 16))
@@ -116,9 +127,9 @@ Public Class FormTests
         Using Setup As Form = Start()
             File.WriteAllText(PortLog, "")
             Ctl(Setup, "D3").Checked = True
-            Ctl(Setup, "LPT").SelectedIndex = 0
+            Ctl(Setup, "LPT").SelectedIndex = 1
             Ctl(Setup, "D0").Checked = True
-            Assert.Equal({New Integer() {632, 8}, New Integer() {888, 1}}, Writes())
+            Assert.Equal({New Integer() {888, 8}, New Integer() {632, 1}}, Writes())
         End Using
     End Sub
 
@@ -132,13 +143,13 @@ Public Class FormTests
             File.WriteAllText(PortLog, "")
             Ctl(Setup, "TuneUp").PerformClick()
             Assert.Equal("108,1", Ctl(Setup, "RF").Text)
-            Assert.Equal(3, Words(632).Count)
+            Assert.Equal(3, Words(888).Count)
             Ctl(Setup, "RF").Text = "107,8"
             Ctl(Setup, "LPT_SIG_Value").SelectedIndex = 0
             File.WriteAllText(PortLog, "")
             Ctl(Setup, "TuneUp").PerformClick()
             Assert.Equal("107,8", Ctl(Setup, "RF").Text)
-            Dim Sent As List(Of Integer()) = Words(632)
+            Dim Sent As List(Of Integer()) = Words(888)
             Assert.Equal({1, 0}, Sent.Select(Function(Word) Word(18)))
             Assert.Equal(1185, Divider(Sent.Last()))
         End Using
@@ -196,7 +207,7 @@ Public Class FormTests
         File.Delete(Path.Combine(Folder, "TDA7330.txt"))
         Dim Setup As Form = Start()
         For Each Bits As Integer In {0, 12, 0, 8, 8}
-            WriteLPTNew.Invoke(Nothing, {632, Bits})
+            WriteLPTNew.Invoke(Nothing, {888, Bits})
             Dim Until As Date = Now.AddMilliseconds(100)
             Do While Now < Until
                 Application.DoEvents()
@@ -206,7 +217,11 @@ Public Class FormTests
         Assert.Equal({"1", "0"}, File.ReadAllLines(Path.Combine(Folder, "TDA7330.txt")))
     End Sub
 
-    Private Shared Function Start() As Form
+    ''' <summary>
+    ''' Shows a new form, from the default config.xml unless KeepConfig leaves the file in place.
+    ''' </summary>
+    Private Shared Function Start(Optional ByVal KeepConfig As Boolean = False) As Form
+        If Not KeepConfig Then File.Delete(Path.Combine(Folder, "config.xml"))
         Dim Setup As Form = Activator.CreateInstance(Program.GetType("FMAvto.FMAvto.Form1"))
         Setup.Show()
         Application.DoEvents()
