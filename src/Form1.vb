@@ -206,7 +206,7 @@ Friend Class Form1
     End Sub
 
     Private Sub SetTuner()
-        Dim IF_Renamed As Integer
+        Dim IntermediateFrequency As Integer
         Dim tmp(23) As Short
         Dim DelayBit, I As Integer
         Dim J As Short
@@ -218,7 +218,7 @@ Friend Class Form1
         Dim STmp As String
         'Convert Value
         Try
-            IF_Renamed = CInt(Adjust.Text)
+            IntermediateFrequency = CInt(Adjust.Text)
         Catch ex As Exception
             MsgBox("Check Adjust")
             Exit Sub
@@ -268,7 +268,7 @@ Friend Class Form1
         ' Adjust and RF are both in kHz here, so their sum divided by the step gives the divider.
         ' Example: 10700 + 101700 = 112400, and 112400 / 100 = 1124. CInt rounds the Double
         ' quotient to the nearest integer, so 112400 / 9 = 12488.9 gives 12489.
-        rtmp = CInt((CInt(IF_Renamed) + CInt(RFN)) / StepN)
+        rtmp = CInt((CInt(IntermediateFrequency) + CInt(RFN)) / StepN)
         STmp = Global.FMAvto.FMAvto.LPT.Bin(rtmp, 14)
         For J = 0 To 13
             ' The 14 characters are stored in reverse: tmp(0) takes the last character of STmp and
@@ -319,7 +319,7 @@ Friend Class Form1
     End Sub
 
     Private Sub OffTuner()
-        Dim IF_Renamed As Integer
+        Dim IntermediateFrequency As Integer
         Dim tmp(23) As Short
         Dim DelayBit, I As Integer
         Dim J As Short
@@ -331,7 +331,7 @@ Friend Class Form1
         Dim STmp As String
         'Convert Value
         Try
-            IF_Renamed = CInt(Adjust.Text)
+            IntermediateFrequency = CInt(Adjust.Text)
         Catch ex As Exception
             MsgBox("Check Adjust")
             Exit Sub
@@ -384,7 +384,7 @@ Friend Class Form1
                 HI = 0
                 W = 0
         End Select
-        rtmp = CInt((CInt(IF_Renamed) + CInt(RFN)) / StepN)
+        rtmp = CInt((CInt(IntermediateFrequency) + CInt(RFN)) / StepN)
         STmp = Global.FMAvto.FMAvto.LPT.Bin(rtmp, 14)
         For J = 0 To 13
             tmp(J) = CShort(Mid(STmp, 14 - J, 1))
@@ -509,7 +509,7 @@ Friend Class Form1
     End Sub
 
     Private Sub XML_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles XML.Click
-        Dim LPTE, DelayBit, StepN, IF_Renamed As Integer
+        Dim LPTE, DelayBit, StepN, IntermediateFrequency As Integer
         Dim LPTI As Integer
         Dim Module_Renamed As [Module]
         Dim Direktory As String
@@ -517,7 +517,7 @@ Friend Class Form1
         Module_Renamed = System.Reflection.Assembly.GetExecutingAssembly.GetModules()(0)
         Direktory = Module_Renamed.FullyQualifiedName
         Try
-            IF_Renamed = CInt(Adjust.Text)
+            IntermediateFrequency = CInt(Adjust.Text)
         Catch ex As Exception
             MsgBox("Check Adjust")
             Exit Sub
@@ -548,7 +548,7 @@ Friend Class Form1
         configxml.SelectSingleNode("/APPCONFIG/TUNER/LPTCE").InnerText = CStr(LPT_CE.SelectedIndex)
         configxml.SelectSingleNode("/APPCONFIG/TUNER/LPTDATA").InnerText = CStr(LPT_DATA.SelectedIndex)
         configxml.SelectSingleNode("/APPCONFIG/TUNER/LPTCL").InnerText = CStr(LPT_CL.SelectedIndex)
-        configxml.SelectSingleNode("/APPCONFIG/TUNER/ADJUST").InnerText = CStr(IF_Renamed)
+        configxml.SelectSingleNode("/APPCONFIG/TUNER/ADJUST").InnerText = CStr(IntermediateFrequency)
         configxml.SelectSingleNode("/APPCONFIG/TUNER/STEPNET").InnerText = CStr(StepN)
         configxml.SelectSingleNode("/APPCONFIG/TUNER/DELAYBIT").InnerText = CStr(DelayBit)
         configxml.SelectSingleNode("/APPCONFIG/SOUND/CARD").InnerText = CStr(SoundCard.SelectedIndex)
@@ -714,7 +714,7 @@ Friend Class Form1
 
 
     Private Sub TuneUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TuneUp.Click
-        Dim IF_Renamed As Integer
+        Dim IntermediateFrequency As Integer
         Dim tmp(23) As Short
         Dim DelayBit As Integer
         Dim DelayStout As Integer
@@ -732,7 +732,7 @@ Friend Class Form1
         Dim DelaySeek As Integer
         'Convert Value
         Try
-            IF_Renamed = CInt(Adjust.Text)
+            IntermediateFrequency = CInt(Adjust.Text)
         Catch ex As Exception
             MsgBox("Check Adjust")
             Exit Sub
@@ -825,7 +825,7 @@ Friend Class Form1
         ' step, plus DelayStout ms whenever SIG matches.
         Do
             If RFN > 108000 Then Exit Do
-            rtmp = CInt((CInt(IF_Renamed) + CInt(RFN)) / StepN)
+            rtmp = CInt((CInt(IntermediateFrequency) + CInt(RFN)) / StepN)
             STmp = Global.FMAvto.FMAvto.LPT.Bin(rtmp, 14)
             For J1 = 0 To 13
                 tmp(J1) = CShort(Mid(STmp, 14 - J1, 1))
@@ -853,7 +853,7 @@ Friend Class Form1
                 K = Global.FMAvto.FMAvto.LPT.ReadLPT(LPTI)
                 STmp1 = Global.FMAvto.FMAvto.LPT.Bin(K, 8)
                 If (CDbl(Mid(STmp1, LPT_STOUT.SelectedIndex + 1, 1)) = 0) Then
-                    K = CInt((CInt(IF_Renamed) + CInt(RFN)) / StepN)
+                    K = CInt((CInt(IntermediateFrequency) + CInt(RFN)) / StepN)
                     STmp = Global.FMAvto.FMAvto.LPT.Bin(K, 14)
                     For J1 = 0 To 13
                         tmp(J1) = CShort(Mid(STmp, 14 - J1, 1))
