@@ -268,7 +268,7 @@ Friend Class Form1
         ' Adjust and RF are both in kHz here, so their sum divided by the step gives the divider.
         ' Example: 10700 + 101700 = 112400, and 112400 / 100 = 1124. CInt rounds the Double
         ' quotient to the nearest integer, so 112400 / 9 = 12488.9 gives 12489.
-        rtmp = CInt((CInt(IntermediateFrequency) + CInt(RFN)) / StepN)
+        rtmp = CInt((IntermediateFrequency + RFN) / StepN)
         STmp = Global.FMAvto.FMAvto.LPT.Bin(rtmp, 14)
         For J = 0 To 13
             ' The 14 characters are stored in reverse: tmp(0) takes the last character of STmp and
@@ -384,7 +384,7 @@ Friend Class Form1
                 HI = 0
                 W = 0
         End Select
-        rtmp = CInt((CInt(IntermediateFrequency) + CInt(RFN)) / StepN)
+        rtmp = CInt((IntermediateFrequency + RFN) / StepN)
         STmp = Global.FMAvto.FMAvto.LPT.Bin(rtmp, 14)
         For J = 0 To 13
             tmp(J) = CShort(Mid(STmp, 14 - J, 1))
@@ -422,7 +422,7 @@ Friend Class Form1
     Private Sub SoundCard_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SoundCard.SelectedIndexChanged
         Dim VolumeCount As Short
         Dim NameSndMixer As String
-        mMixer.OpenMixer(CInt(SoundCard.SelectedIndex))
+        mMixer.OpenMixer(SoundCard.SelectedIndex)
         SoundMixer.Items.Clear()
         ' Slots 0 to 7 are volume lines and slots 8 to 15 are the mute controls of the same lines.
         ' Only slots with a non-empty szName are listed. The "(n)" suffix carries the slot number,
@@ -485,7 +485,7 @@ Friend Class Form1
     End Sub
 
     Private Sub SoundVolue_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SoundVolue.Scroll
-        mMixer.Volume(CurentMixer) = CStr(SoundVolue.Value)
+        mMixer.Volume(CurentMixer) = SoundVolue.Value
         SoundVol1.Text = CStr(SoundVolue.Value)
     End Sub
 
@@ -825,7 +825,7 @@ Friend Class Form1
         ' step, plus DelayStout ms whenever SIG matches.
         Do
             If RFN > 108000 Then Exit Do
-            rtmp = CInt((CInt(IntermediateFrequency) + CInt(RFN)) / StepN)
+            rtmp = CInt((IntermediateFrequency + RFN) / StepN)
             STmp = Global.FMAvto.FMAvto.LPT.Bin(rtmp, 14)
             For J1 = 0 To 13
                 tmp(J1) = CShort(Mid(STmp, 14 - J1, 1))
@@ -853,7 +853,7 @@ Friend Class Form1
                 K = Global.FMAvto.FMAvto.LPT.ReadLPT(LPTI)
                 STmp1 = Global.FMAvto.FMAvto.LPT.Bin(K, 8)
                 If (CDbl(Mid(STmp1, LPT_STOUT.SelectedIndex + 1, 1)) = 0) Then
-                    K = CInt((CInt(IntermediateFrequency) + CInt(RFN)) / StepN)
+                    K = CInt((IntermediateFrequency + RFN) / StepN)
                     STmp = Global.FMAvto.FMAvto.LPT.Bin(K, 14)
                     For J1 = 0 To 13
                         tmp(J1) = CShort(Mid(STmp, 14 - J1, 1))
@@ -874,14 +874,14 @@ Friend Class Form1
                     ' RFN is in kHz, so adding StepN moves one step: 101700 + 100 = 101800, which
                     ' is shown as 101.8 with the current culture's separator.
                     RFN = RFN + StepN
-                    RF.Text = CStr(CDbl(CDbl(RFN) / 1000))
+                    RF.Text = CStr(RFN / 1000)
                     ' Refresh paints the new RF text at once, because the loop keeps the message
                     ' queue from running.
                     Me.Refresh()
                 End If
             Else
                 RFN = RFN + StepN
-                RF.Text = CStr(CDbl(CDbl(RFN) / 1000))
+                RF.Text = CStr(RFN / 1000)
                 Me.Refresh()
             End If
         Loop
