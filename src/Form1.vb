@@ -16,7 +16,7 @@ Friend Class Form1
     ''' <summary>
     ''' File number used by PrintLine in Timer1_Tick and closed in Form1_Disposed.
     ''' </summary>
-    Private fFile As Object
+    Private fFile As Integer
     ''' <summary>
     ''' Last sampled level of the TDA clock bit, used to detect edges in Timer1_Tick.
     ''' </summary>
@@ -45,7 +45,7 @@ Friend Class Form1
         ' Any failure while closing the log file is swallowed, so closing the form raises nothing
         ' from this step.
         Try
-            FileClose(CInt(fFile))
+            FileClose(fFile)
         Catch ex As Exception
         End Try
     End Sub
@@ -706,7 +706,7 @@ Friend Class Form1
         ' character n + 1 of the 8-character string.
         If (CDbl(Mid(DataStr, LPT_TDA_CL.SelectedIndex + 1, 1)) = 1) And OLdClockOne = False Then
             OLdClockOne = True
-            PrintLine(CInt(fFile), Mid(DataStr, LPT_TDA_DATA.SelectedIndex + 1, 1))
+            PrintLine(fFile, Mid(DataStr, LPT_TDA_DATA.SelectedIndex + 1, 1))
         ElseIf (CDbl(Mid(DataStr, LPT_TDA_CL.SelectedIndex + 1, 1)) = 0) And OLdClockOne = True Then
             OLdClockOne = False
         End If
