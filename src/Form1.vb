@@ -208,7 +208,7 @@ Friend Class Form1
     Private Sub SetTuner()
         Dim IntermediateFrequency As Integer
         Dim tmp(23) As Short
-        Dim DelayBit, I As Integer
+        Dim DelayBit As Integer
         Dim J As Short
         Dim LPTI As Integer
         Dim rtmp As Integer
@@ -321,7 +321,7 @@ Friend Class Form1
     Private Sub OffTuner()
         Dim IntermediateFrequency As Integer
         Dim tmp(23) As Short
-        Dim DelayBit, I As Integer
+        Dim DelayBit As Integer
         Dim J As Short
         Dim LPTI As Integer
         Dim rtmp As Integer
@@ -509,7 +509,7 @@ Friend Class Form1
     End Sub
 
     Private Sub XML_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles XML.Click
-        Dim LPTE, DelayBit, StepN, IntermediateFrequency As Integer
+        Dim DelayBit, StepN, IntermediateFrequency As Integer
         Dim LPTI As Integer
         Dim Module_Renamed As [Module]
         Dim Direktory As String
@@ -718,10 +718,9 @@ Friend Class Form1
         Dim tmp(23) As Short
         Dim DelayBit As Integer
         Dim DelayStout As Integer
-        Dim J, K As Integer
+        Dim K As Integer
         Dim J1 As Short
         Dim LPTI As Integer
-        Dim TUNTO As Integer
         Dim rtmp As Integer
         Dim RFN As Integer
         Dim StepN As Integer
