@@ -63,10 +63,8 @@ Friend Class Form1
     ''' matches Vid_16c0*. WaitForExit blocks the caller until devcon finishes.
     ''' </summary>
     Private Sub OnOffUsb(ByVal OnOff As Boolean)
-        Dim Module_Renamed As [Module]
         Dim Direktory As String
-        Module_Renamed = System.Reflection.Assembly.GetExecutingAssembly.GetModules()(0)
-        Direktory = Module_Renamed.FullyQualifiedName
+        Direktory = Assembly.GetExecutingAssembly.GetModules()(0).FullyQualifiedName
         Direktory = Direktory.Substring(0, Direktory.LastIndexOf("\"))
         procDE = New Process
         procDE.StartInfo.FileName = Direktory & "\devcon.exe"
@@ -87,13 +85,11 @@ Friend Class Form1
     End Sub
    
     Private Sub Form1_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
-        Dim Module_Renamed As [Module]
         Dim Direktory As String
         Dim i As Integer
         Dim CardList() As String
         Dim CardCount As Integer
-        Module_Renamed = System.Reflection.Assembly.GetExecutingAssembly.GetModules()(0)
-        Direktory = Module_Renamed.FullyQualifiedName
+        Direktory = Assembly.GetExecutingAssembly.GetModules()(0).FullyQualifiedName
         OnOffUsb(True)
         Direktory = Direktory.Substring(0, Direktory.LastIndexOf("\")) & "\config.xml"
         configxml = New XmlDocument
@@ -511,11 +507,9 @@ Friend Class Form1
     Private Sub XML_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles XML.Click
         Dim DelayBit, StepN, IntermediateFrequency As Integer
         Dim LPTI As Integer
-        Dim Module_Renamed As [Module]
         Dim Direktory As String
 
-        Module_Renamed = System.Reflection.Assembly.GetExecutingAssembly.GetModules()(0)
-        Direktory = Module_Renamed.FullyQualifiedName
+        Direktory = Assembly.GetExecutingAssembly.GetModules()(0).FullyQualifiedName
         Try
             IntermediateFrequency = CInt(Adjust.Text)
         Catch ex As Exception
