@@ -63,12 +63,12 @@ Friend Class Form1
     ''' matches Vid_16c0*. WaitForExit blocks the caller until devcon finishes.
     ''' </summary>
     Private Sub OnOffUsb(ByVal OnOff As Boolean)
-        Dim Direktory As String
-        Direktory = Assembly.GetExecutingAssembly.GetModules()(0).FullyQualifiedName
-        Direktory = Direktory.Substring(0, Direktory.LastIndexOf("\"))
+        Dim Directory As String
+        Directory = Assembly.GetExecutingAssembly.GetModules()(0).FullyQualifiedName
+        Directory = Directory.Substring(0, Directory.LastIndexOf("\"))
         procDE = New Process
-        procDE.StartInfo.FileName = Direktory & "\devcon.exe"
-        procDE.StartInfo.WorkingDirectory = Direktory
+        procDE.StartInfo.FileName = Directory & "\devcon.exe"
+        procDE.StartInfo.WorkingDirectory = Directory
         If (OnOff = True) Then
             procDE.StartInfo.Arguments = "enable USB\Vid_16c0*"
         Else
@@ -85,23 +85,23 @@ Friend Class Form1
     End Sub
    
     Private Sub Form1_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
-        Dim Direktory As String
+        Dim Directory As String
         Dim i As Integer
         Dim CardList() As String
         Dim CardCount As Integer
-        Direktory = Assembly.GetExecutingAssembly.GetModules()(0).FullyQualifiedName
+        Directory = Assembly.GetExecutingAssembly.GetModules()(0).FullyQualifiedName
         OnOffUsb(True)
-        Direktory = Direktory.Substring(0, Direktory.LastIndexOf("\")) & "\config.xml"
+        Directory = Directory.Substring(0, Directory.LastIndexOf("\")) & "\config.xml"
         configxml = New XmlDocument
         ' Any load failure, whether the file is missing or malformed, replaces config.xml with
         ' these defaults and loads it again. The FileStream creates or truncates the file before
         ' the writer fills it.
         Try
-            configxml.Load(Direktory)
+            configxml.Load(Directory)
         Catch ex As Exception
-            Dim fs As System.IO.FileStream = New System.IO.FileStream(Direktory, IO.FileMode.Create, IO.FileAccess.Write, IO.FileShare.Write)
+            Dim fs As System.IO.FileStream = New System.IO.FileStream(Directory, IO.FileMode.Create, IO.FileAccess.Write, IO.FileShare.Write)
             fs.Close()
-            Dim sw As IO.StreamWriter = New IO.StreamWriter(Direktory, False, System.Text.Encoding.ASCII)
+            Dim sw As IO.StreamWriter = New IO.StreamWriter(Directory, False, System.Text.Encoding.ASCII)
             sw.Write("<APPCONFIG>" & vbCrLf & _
               "  <TUNER>" & vbCrLf & _
               "    <LPT>888</LPT>" & vbCrLf & _
@@ -119,7 +119,7 @@ Friend Class Form1
               "  </SOUND>" & vbCrLf & _
               "</APPCONFIG>" & vbCrLf)
             sw.Close()
-            configxml.Load(Direktory)
+            configxml.Load(Directory)
         End Try
 
         StepNet.Items.Add("1")
@@ -189,7 +189,7 @@ Friend Class Form1
         SoundVol1.Text = CStr(SoundVolue.Value)
         mMixer.Volume(CurentMixer) = SoundVolue.Value
         fFile = FreeFile()
-        FileOpen(fFile, Direktory.Substring(0, Direktory.LastIndexOf("\")) & "\TDA7330.txt", OpenMode.Output)
+        FileOpen(fFile, Directory.Substring(0, Directory.LastIndexOf("\")) & "\TDA7330.txt", OpenMode.Output)
         Timer1.Enabled = True
         ' Subscribed last, after the USB device is enabled and the lists are filled.
         ' Form1_Disposed removes the handler, because otherwise the static SystemEvents would keep
@@ -507,9 +507,9 @@ Friend Class Form1
     Private Sub XML_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles XML.Click
         Dim DelayBit, StepN, IntermediateFrequency As Integer
         Dim LPTI As Integer
-        Dim Direktory As String
+        Dim Directory As String
 
-        Direktory = Assembly.GetExecutingAssembly.GetModules()(0).FullyQualifiedName
+        Directory = Assembly.GetExecutingAssembly.GetModules()(0).FullyQualifiedName
         Try
             IntermediateFrequency = CInt(Adjust.Text)
         Catch ex As Exception
@@ -534,7 +534,7 @@ Friend Class Form1
             MsgBox("Check Delay")
             Exit Sub
         End Try
-        Direktory = Direktory.Substring(0, Direktory.LastIndexOf("\")) & "\config.xml"
+        Directory = Directory.Substring(0, Directory.LastIndexOf("\")) & "\config.xml"
         ' Every SelectSingleNode path must exist in the loaded file, and the defaults written in
         ' Form1_Load contain all ten. LPT is saved as the port address and the pin fields as list
         ' indexes.
@@ -548,7 +548,7 @@ Friend Class Form1
         configxml.SelectSingleNode("/APPCONFIG/SOUND/CARD").InnerText = CStr(SoundCard.SelectedIndex)
         configxml.SelectSingleNode("/APPCONFIG/SOUND/MIXER").InnerText = CStr(CurentMixer)
         configxml.SelectSingleNode("/APPCONFIG/SOUND/VOLUME").InnerText = CStr(SoundVolue.Value)
-        configxml.Save(Direktory)
+        configxml.Save(Directory)
     End Sub
 
     Private Sub D0_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles D0.CheckedChanged
