@@ -11,7 +11,7 @@ Friend Class Form1
     ''' <summary>
     ''' Mixer slot from 0 to 15, taken from the "(n)" suffix of the selected SoundMixer item.
     ''' </summary>
-    Private CurentMixer As Short
+    Private CurrentMixer As Short
     Private configxml As XmlDocument
     ''' <summary>
     ''' File number used by PrintLine in Timer1_Tick and closed in Form1_Disposed.
@@ -20,7 +20,7 @@ Friend Class Form1
     ''' <summary>
     ''' Last sampled level of the TDA clock bit, used to detect edges in Timer1_Tick.
     ''' </summary>
-    Private OLdClockOne As Boolean
+    Private OldClockOne As Boolean
 
     ''' <summary>
     ''' On suspend, the tuner gets its off word before the USB device is disabled. On resume, the
@@ -187,7 +187,7 @@ Friend Class Form1
         Next i
         SoundVolue.Value = CInt(configxml.SelectSingleNode("/APPCONFIG/SOUND/VOLUME").InnerText)
         SoundVol1.Text = CStr(SoundVolue.Value)
-        mMixer.Volume(CurentMixer) = SoundVolue.Value
+        mMixer.Volume(CurrentMixer) = SoundVolue.Value
         fFile = FreeFile()
         FileOpen(fFile, Directory.Substring(0, Directory.LastIndexOf("\")) & "\TDA7330.txt", OpenMode.Output)
         Timer1.Enabled = True
@@ -472,8 +472,8 @@ Friend Class Form1
         ' 16, 17 - 15 - 1) gives "0".
         For I = Len(SoundMixer.Items(SoundMixer.SelectedIndex)) To 1 Step -1
             If (Mid(SoundMixer.Items(SoundMixer.SelectedIndex), I, 1) = "(") Then
-                CurentMixer = CShort(Mid(SoundMixer.Items(SoundMixer.SelectedIndex), I + 1, Len(SoundMixer.Items(SoundMixer.SelectedIndex)) - I - 1))
-                SoundVolue.Value = mMixer.Volume(CurentMixer)
+                CurrentMixer = CShort(Mid(SoundMixer.Items(SoundMixer.SelectedIndex), I + 1, Len(SoundMixer.Items(SoundMixer.SelectedIndex)) - I - 1))
+                SoundVolue.Value = mMixer.Volume(CurrentMixer)
                 SoundVol1.Text = CStr(SoundVolue.Value)
                 Exit For
             End If
@@ -481,7 +481,7 @@ Friend Class Form1
     End Sub
 
     Private Sub SoundVolue_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SoundVolue.Scroll
-        mMixer.Volume(CurentMixer) = SoundVolue.Value
+        mMixer.Volume(CurrentMixer) = SoundVolue.Value
         SoundVol1.Text = CStr(SoundVolue.Value)
     End Sub
 
@@ -494,7 +494,7 @@ Friend Class Form1
                 ' number, puts the slider value back in the box.
                 If SoundVolInt > 0 And SoundVolInt < 100 Then
                     SoundVolue.Value = SoundVolInt
-                    mMixer.Volume(CurentMixer) = SoundVolue.Value
+                    mMixer.Volume(CurrentMixer) = SoundVolue.Value
                 Else
                     SoundVol1.Text = CStr(SoundVolue.Value)
                 End If
@@ -546,7 +546,7 @@ Friend Class Form1
         configxml.SelectSingleNode("/APPCONFIG/TUNER/STEPNET").InnerText = CStr(StepN)
         configxml.SelectSingleNode("/APPCONFIG/TUNER/DELAYBIT").InnerText = CStr(DelayBit)
         configxml.SelectSingleNode("/APPCONFIG/SOUND/CARD").InnerText = CStr(SoundCard.SelectedIndex)
-        configxml.SelectSingleNode("/APPCONFIG/SOUND/MIXER").InnerText = CStr(CurentMixer)
+        configxml.SelectSingleNode("/APPCONFIG/SOUND/MIXER").InnerText = CStr(CurrentMixer)
         configxml.SelectSingleNode("/APPCONFIG/SOUND/VOLUME").InnerText = CStr(SoundVolue.Value)
         configxml.Save(Directory)
     End Sub
@@ -695,14 +695,14 @@ Friend Class Form1
         End If
         DataD = Global.FMAvto.FMAvto.LPT.ReadLPT(MyLPT)
         DataStr = Global.FMAvto.FMAvto.LPT.Bin(DataD, 8)
-        ' Logs one data bit per rising edge of the TDA clock line. OLdClockOne remembers the last
+        ' Logs one data bit per rising edge of the TDA clock line. OldClockOne remembers the last
         ' level, so a clock held at 1 writes only once and a return to 0 re-arms it. Index n reads
         ' character n + 1 of the 8-character string.
-        If (CDbl(Mid(DataStr, LPT_TDA_CL.SelectedIndex + 1, 1)) = 1) And OLdClockOne = False Then
-            OLdClockOne = True
+        If (CDbl(Mid(DataStr, LPT_TDA_CL.SelectedIndex + 1, 1)) = 1) And OldClockOne = False Then
+            OldClockOne = True
             PrintLine(fFile, Mid(DataStr, LPT_TDA_DATA.SelectedIndex + 1, 1))
-        ElseIf (CDbl(Mid(DataStr, LPT_TDA_CL.SelectedIndex + 1, 1)) = 0) And OLdClockOne = True Then
-            OLdClockOne = False
+        ElseIf (CDbl(Mid(DataStr, LPT_TDA_CL.SelectedIndex + 1, 1)) = 0) And OldClockOne = True Then
+            OldClockOne = False
         End If
     End Sub
 
