@@ -29,7 +29,7 @@ Partial Class Form1
         Me.Button2 = New System.Windows.Forms.Button
         Me.GroupBox1 = New System.Windows.Forms.GroupBox
         Me.SoundVol1 = New System.Windows.Forms.TextBox
-        Me.SoundVolue = New System.Windows.Forms.TrackBar
+        Me.SoundVolume = New System.Windows.Forms.TrackBar
         Me.SoundMixer = New System.Windows.Forms.ComboBox
         Me.SoundCard = New System.Windows.Forms.ComboBox
         Me.Tuner = New System.Windows.Forms.GroupBox
@@ -79,7 +79,7 @@ Partial Class Form1
         Me.LPT_SIG = New System.Windows.Forms.ComboBox
         Me.TuneUp = New System.Windows.Forms.Button
         Me.GroupBox1.SuspendLayout()
-        CType(Me.SoundVolue, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.SoundVolume, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.Tuner.SuspendLayout()
         Me.GroupBox10.SuspendLayout()
         Me.GroupBox9.SuspendLayout()
@@ -122,7 +122,7 @@ Partial Class Form1
         'GroupBox1
         '
         Me.GroupBox1.Controls.Add(Me.SoundVol1)
-        Me.GroupBox1.Controls.Add(Me.SoundVolue)
+        Me.GroupBox1.Controls.Add(Me.SoundVolume)
         Me.GroupBox1.Controls.Add(Me.SoundMixer)
         Me.GroupBox1.Controls.Add(Me.SoundCard)
         Me.GroupBox1.Location = New System.Drawing.Point(0, 0)
@@ -139,13 +139,13 @@ Partial Class Form1
         Me.SoundVol1.Size = New System.Drawing.Size(36, 20)
         Me.SoundVol1.TabIndex = 8
         '
-        'SoundVolue
+        'SoundVolume
         '
-        Me.SoundVolue.Location = New System.Drawing.Point(4, 67)
-        Me.SoundVolue.Maximum = 100
-        Me.SoundVolue.Name = "SoundVolue"
-        Me.SoundVolue.Size = New System.Drawing.Size(177, 45)
-        Me.SoundVolue.TabIndex = 5
+        Me.SoundVolume.Location = New System.Drawing.Point(4, 67)
+        Me.SoundVolume.Maximum = 100
+        Me.SoundVolume.Name = "SoundVolume"
+        Me.SoundVolume.Size = New System.Drawing.Size(177, 45)
+        Me.SoundVolume.TabIndex = 5
         '
         'SoundMixer
         '
@@ -636,7 +636,7 @@ Partial Class Form1
         Me.Text = "FMAvto Setting"
         Me.GroupBox1.ResumeLayout(False)
         Me.GroupBox1.PerformLayout()
-        CType(Me.SoundVolue, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.SoundVolume, System.ComponentModel.ISupportInitialize).EndInit()
         Me.Tuner.ResumeLayout(False)
         Me.GroupBox10.ResumeLayout(False)
         Me.GroupBox9.ResumeLayout(False)
@@ -669,7 +669,7 @@ Partial Class Form1
     Friend WithEvents Button2 As System.Windows.Forms.Button
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents SoundVol1 As System.Windows.Forms.TextBox
-    Friend WithEvents SoundVolue As System.Windows.Forms.TrackBar
+    Friend WithEvents SoundVolume As System.Windows.Forms.TrackBar
     Friend WithEvents SoundMixer As System.Windows.Forms.ComboBox
     Friend WithEvents SoundCard As System.Windows.Forms.ComboBox
     Friend WithEvents Tuner As System.Windows.Forms.GroupBox

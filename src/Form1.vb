@@ -185,9 +185,9 @@ Friend Class Form1
         For i = 0 To SoundMixer.Items.Count - 1
             If SoundMixer.Items(i).EndsWith("(" & configxml.SelectSingleNode("/APPCONFIG/SOUND/MIXER").InnerText & ")") Then SoundMixer.SelectedIndex = i
         Next i
-        SoundVolue.Value = CInt(configxml.SelectSingleNode("/APPCONFIG/SOUND/VOLUME").InnerText)
-        SoundVol1.Text = CStr(SoundVolue.Value)
-        mMixer.Volume(CurrentMixer) = SoundVolue.Value
+        SoundVolume.Value = CInt(configxml.SelectSingleNode("/APPCONFIG/SOUND/VOLUME").InnerText)
+        SoundVol1.Text = CStr(SoundVolume.Value)
+        mMixer.Volume(CurrentMixer) = SoundVolume.Value
         fFile = FreeFile()
         FileOpen(fFile, Directory.Substring(0, Directory.LastIndexOf("\")) & "\TDA7330.txt", OpenMode.Output)
         Timer1.Enabled = True
@@ -473,16 +473,16 @@ Friend Class Form1
         For I = Len(SoundMixer.Items(SoundMixer.SelectedIndex)) To 1 Step -1
             If (Mid(SoundMixer.Items(SoundMixer.SelectedIndex), I, 1) = "(") Then
                 CurrentMixer = CShort(Mid(SoundMixer.Items(SoundMixer.SelectedIndex), I + 1, Len(SoundMixer.Items(SoundMixer.SelectedIndex)) - I - 1))
-                SoundVolue.Value = mMixer.Volume(CurrentMixer)
-                SoundVol1.Text = CStr(SoundVolue.Value)
+                SoundVolume.Value = mMixer.Volume(CurrentMixer)
+                SoundVol1.Text = CStr(SoundVolume.Value)
                 Exit For
             End If
         Next I
     End Sub
 
-    Private Sub SoundVolue_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SoundVolue.Scroll
-        mMixer.Volume(CurrentMixer) = SoundVolue.Value
-        SoundVol1.Text = CStr(SoundVolue.Value)
+    Private Sub SoundVolume_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SoundVolume.Scroll
+        mMixer.Volume(CurrentMixer) = SoundVolume.Value
+        SoundVol1.Text = CStr(SoundVolume.Value)
     End Sub
 
     Private Sub SoundVol1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles SoundVol1.KeyDown
@@ -493,13 +493,13 @@ Friend Class Form1
                 ' Only 1 to 99 is accepted from the box. Any other number, or text that is not a
                 ' number, puts the slider value back in the box.
                 If SoundVolInt > 0 And SoundVolInt < 100 Then
-                    SoundVolue.Value = SoundVolInt
-                    mMixer.Volume(CurrentMixer) = SoundVolue.Value
+                    SoundVolume.Value = SoundVolInt
+                    mMixer.Volume(CurrentMixer) = SoundVolume.Value
                 Else
-                    SoundVol1.Text = CStr(SoundVolue.Value)
+                    SoundVol1.Text = CStr(SoundVolume.Value)
                 End If
             Catch ex As Exception
-                SoundVol1.Text = CStr(SoundVolue.Value)
+                SoundVol1.Text = CStr(SoundVolume.Value)
             End Try
         End If
     End Sub
@@ -547,7 +547,7 @@ Friend Class Form1
         configxml.SelectSingleNode("/APPCONFIG/TUNER/DELAYBIT").InnerText = CStr(DelayBit)
         configxml.SelectSingleNode("/APPCONFIG/SOUND/CARD").InnerText = CStr(SoundCard.SelectedIndex)
         configxml.SelectSingleNode("/APPCONFIG/SOUND/MIXER").InnerText = CStr(CurrentMixer)
-        configxml.SelectSingleNode("/APPCONFIG/SOUND/VOLUME").InnerText = CStr(SoundVolue.Value)
+        configxml.SelectSingleNode("/APPCONFIG/SOUND/VOLUME").InnerText = CStr(SoundVolume.Value)
         configxml.Save(Directory)
     End Sub
 

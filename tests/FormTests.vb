@@ -56,7 +56,7 @@ Public Class FormTests
             Assert.Equal({"10650", "50", "LPT2", "LINEIN/Line In(1)"}, {"Adjust", "StepNet", "LPT", "SoundMixer"}.Select(Function(Name) Ctl(Setup, Name).Text))
             Ctl(Setup, "SoundMixer").SelectedIndex = 0
             Ctl(Setup, "SoundMixer").SelectedIndex = 1
-            Assert.Equal(42, Ctl(Setup, "SoundVolue").Value)
+            Assert.Equal(42, Ctl(Setup, "SoundVolume").Value)
         End Using
     End Sub
 
@@ -174,14 +174,14 @@ Public Class FormTests
             Press(Ctl(Setup, "SoundVol1"))
             Ctl(Setup, "SoundMixer").SelectedIndex = 0
             Ctl(Setup, "SoundMixer").SelectedIndex = 1
-            Assert.Equal(42, Ctl(Setup, "SoundVolue").Value)
+            Assert.Equal(42, Ctl(Setup, "SoundVolume").Value)
             Assert.Equal("42", Ctl(Setup, "SoundVol1").Text)
         End Using
     End Sub
 
     <Fact> Public Sub VolumeBoxPutsTheSliderBackForValuesOutOfRange()
         Using Setup As Form = Start()
-            Dim Slider As String = CStr(Ctl(Setup, "SoundVolue").Value)
+            Dim Slider As String = CStr(Ctl(Setup, "SoundVolume").Value)
             For Each Typed As String In {"0", "150", "x"}
                 Ctl(Setup, "SoundVol1").Text = Typed
                 Press(Ctl(Setup, "SoundVol1"))
@@ -193,12 +193,12 @@ Public Class FormTests
     <Fact> Public Sub SliderSetsTheLineVolume()
         Using Setup As Form = Start()
             Ctl(Setup, "SoundMixer").SelectedIndex = 2
-            Ctl(Setup, "SoundVolue").Value = 30
-            GetType(TrackBar).GetMethod("OnScroll", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Ctl(Setup, "SoundVolue"), {EventArgs.Empty})
+            Ctl(Setup, "SoundVolume").Value = 30
+            GetType(TrackBar).GetMethod("OnScroll", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Ctl(Setup, "SoundVolume"), {EventArgs.Empty})
             Assert.Equal("30", Ctl(Setup, "SoundVol1").Text)
             Ctl(Setup, "SoundMixer").SelectedIndex = 0
             Ctl(Setup, "SoundMixer").SelectedIndex = 2
-            Assert.Equal(30, Ctl(Setup, "SoundVolue").Value)
+            Assert.Equal(30, Ctl(Setup, "SoundVolume").Value)
         End Using
     End Sub
 
